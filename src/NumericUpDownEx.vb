@@ -1,0 +1,52 @@
+Imports System.ComponentModel
+Imports System.Windows.Forms
+
+<System.Drawing.ToolboxBitmap(GetType(System.Windows.Forms.NumericUpDown))> _
+Class NumericUpDownEx
+    Inherits NumericUpDown
+    Public Sub New()
+        Me.TextAlign = HorizontalAlignment.Right
+        Me.ThousandsSeparator = True
+        ' Holding an arrow steps through these increments in order, from 100 up to 100,000,000.
+        Me.Accelerations.Add(New NumericUpDownAcceleration(2, 100))
+        Me.Accelerations.Add(New NumericUpDownAcceleration(2, 1000))
+        Me.Accelerations.Add(New NumericUpDownAcceleration(2, 10000))
+        Me.Accelerations.Add(New NumericUpDownAcceleration(2, 100000))
+        Me.Accelerations.Add(New NumericUpDownAcceleration(2, 1000000))
+        Me.Accelerations.Add(New NumericUpDownAcceleration(2, 10000000))
+        Me.Accelerations.Add(New NumericUpDownAcceleration(2, 100000000))
+    End Sub
+    Protected Overrides Sub OnTextBoxTextChanged(source As Object, e As EventArgs)
+        MyBase.OnTextBoxTextChanged(source, e)
+        ' Clearing the box refills it with Minimum if positive, otherwise 0. ValidateEditText then
+        ' commits it, so the text is never left empty.
+        If Me.Text.Length = 0 Then
+            If Me.Minimum > 0 Then
+                Me.Text = Me.Minimum
+            Else
+                Me.Text = 0
+            End If
+        End If
+        Me.ValidateEditText()
+    End Sub
+    ''' <summary>
+    ''' Clamps to Minimum/Maximum instead of letting the base setter throw. This applies only when
+    ''' the call is made through a NumericUpDownEx reference.
+    ''' </summary>
+    <DefaultValue(0F)> _
+    Public Shadows Property Value As Decimal
+        Get
+            Return MyBase.Value
+        End Get
+        Set(value As Decimal)
+            Dim d As Decimal = value
+            If d > Me.Maximum Then
+                MyBase.Value = Me.Maximum
+            ElseIf d < Me.Minimum Then
+                MyBase.Value = Me.Minimum
+            Else
+                MyBase.Value = value
+            End If
+        End Set
+    End Property
+End Class
