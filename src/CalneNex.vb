@@ -119,6 +119,7 @@ Friend Class ListViewEx
 
     Public Sub New()
         Me.DoubleBuffered = True
+        Me.CreateHandle()
     End Sub
 
     Public Delegate Sub ItemSelectedEventHandler(ByVal sender As ListViewEx, ByVal e As ListViewItemSelectionChangedEventArgs)

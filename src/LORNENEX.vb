@@ -6,6 +6,25 @@ Friend Class cEA
     Dim size As UShort
     Friend itemcount(3) As UShort
     Friend itemoffset(3) As Integer
+    ''' <summary>
+    ''' Image item types, in the order of mEA.s类型 and as the type word of frm动画's saved items.
+    ''' </summary>
+    Enum 类型
+        单色 = 1
+        CGⅠ
+        CGⅡ
+        Y轴移动
+        摇镜头Ⅰ
+        摇镜头Ⅱ
+        摇镜头ⅠandⅡ
+        摇镜头ⅡandⅠ
+        放大Ⅰ
+        放大Ⅱ
+        复制Ⅰ
+        复制Ⅱ
+        复制Ⅲ
+        继续动作
+    End Enum
     Shared Function head() As Byte()
         ' 32 bytes, matching what the constructor reads. Only the magic and the next three bytes
         ' are set, so all counts and offsets are 0.
@@ -405,6 +424,7 @@ Friend Class cLs
         Function decoding() As Byte()
             bit = 0
             ReDim decoding(l - 1)
+            Dim d() As Byte = decoding
             Dim p As Integer = 0
             Dim c As Integer = 0
             Dim de As Integer = 0
@@ -414,7 +434,7 @@ Friend Class cLs
             While True
                 c = getcode()
                 If c < 256 Then
-                    decoding(p) = dic(c)
+                    d(p) = dic(c)
                     p += 1
                     l -= 1
                 Else
@@ -425,7 +445,7 @@ Friend Class cLs
                         ' Copies one byte at a time, so a distance shorter than the length repeats
                         ' recent output. Distance 1 with length 5 writes the previous byte five
                         ' times. A distance past the start is clamped to index 0.
-                        decoding(p) = decoding(Math.Max(p - c, 0))
+                        d(p) = d(Math.Max(p - c, 0))
                         p += 1
                         ' Stops as soon as the buffer of dstlen bytes is full, even in the middle
                         ' of a reference, so overlong input never writes past the end.

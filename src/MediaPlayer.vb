@@ -66,7 +66,7 @@ Class MediaPlayer
 
         ' The path is quoted so MCI accepts paths with spaces.
         mciCommands_open = "open """ & Music & """ alias music"
-        mciSendString(mciCommands_open, Nothing, 0, 0)
+        mciSendString(mciCommands_open, "", 0, 0)
 
         ' MCI writes the reply as text into a null-filled buffer, so the text ends at the first
         ' Chr(0). UpdateView treats the value as milliseconds.
@@ -80,14 +80,14 @@ Class MediaPlayer
     Public Sub Play()
         Mode = "playing"
 
-        mciSendString("play music", Nothing, 0, 0)
+        mciSendString("play music", "", 0, 0)
 
         tmr.Start()
     End Sub
     Public Sub Pause()
         Mode = "paused"
 
-        mciSendString("pause music", Nothing, 0, 0)
+        mciSendString("pause music", "", 0, 0)
 
         tmr.Stop()
         ' False shows the current position instead of the total length.
@@ -96,24 +96,24 @@ Class MediaPlayer
     Public Sub ResumePlay()
         Mode = "playing"
 
-        mciSendString("play music", Nothing, 0, 0)
+        mciSendString("play music", "", 0, 0)
 
         tmr.Start()
     End Sub
     Public Sub StopPlay()
         Mode = "stopped"
 
-        mciSendString("stop music", Nothing, 0, 0)
+        mciSendString("stop music", "", 0, 0)
 
         tmr.Stop()
-        mciSendString("seek music to start", Nothing, 0, 0)
+        mciSendString("seek music to start", "", 0, 0)
         prg.Value = 0
         UpdateView()
     End Sub
     Public Sub ClosePlay()
         Mode = "stopped"
 
-        mciSendString("close music", Nothing, 0, 0)
+        mciSendString("close music", "", 0, 0)
 
         tmr.Stop()
         prg.Value = 0
@@ -152,13 +152,13 @@ Class MediaPlayer
     ''' </summary>
     Public Sub Seek(ByVal pos As Integer)
         If pos < 0 Then
-            mciSendString("seek music to start", Nothing, 0, 0)
+            mciSendString("seek music to start", "", 0, 0)
             prg.Value = 0
         ElseIf pos > prg.Maximum Then
-            mciSendString("seek music to end", Nothing, 0, 0)
+            mciSendString("seek music to end", "", 0, 0)
             prg.Value = prg.Maximum
         Else
-            mciSendString("seek music to " & pos, Nothing, 0, 0)
+            mciSendString("seek music to " & pos, "", 0, 0)
             prg.Value = pos
         End If
 

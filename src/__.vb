@@ -7,6 +7,7 @@ Partial Friend Class frmLvw动画
         Me.TopLevel = False
         Me.Parent = frmLvw.split1.Panel2
         Me.Dock = DockStyle.Fill
+        Me.Show()
         InitializeControl()
     End Sub
 

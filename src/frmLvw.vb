@@ -7,6 +7,7 @@ Partial Friend Class frmLvw
         Me.TopLevel = False
         Me.Parent = frmMain.pnl
         Me.Dock = DockStyle.Fill
+        Me.Show()
 
         InitializeControl()
     End Sub

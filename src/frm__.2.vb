@@ -6,6 +6,7 @@ Partial Friend Class frm扩展
         ' as a child control.
         Me.Parent = frmMain.pnl
         Me.Dock = DockStyle.Fill
+        Me.Show()
         tip = New ToolTip()
     End Sub
 

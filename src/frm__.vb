@@ -9,6 +9,7 @@ Friend Class frm动画
         Me.TopLevel = False
         Me.Parent = frmLvw.split0.Panel2
         Me.Dock = DockStyle.Fill
+        Me.Show()
     End Sub
 #End Region
 

@@ -74,7 +74,7 @@ Module mEA
         Select Case i
             Case Is < 1, Is > 21
             Case Else
-                Return i扩展(i)
+                Return i扩展.文字风格(i)
         End Select
         Return 4
     End Function

@@ -1,0 +1,124 @@
+Imports System.Collections.Concurrent
+Imports System.Runtime.ExceptionServices
+Imports System.Threading
+Imports CalneNex
+
+''' <summary>
+''' Runs the program's forms on one thread, as the program itself does: VB's default form
+''' instances (My.Forms) belong to the thread that made them.
+''' </summary>
+Module UI
+    Private ReadOnly work As New BlockingCollection(Of Action)
+    Private ReadOnly worker As Thread = Begin()
+
+    Private Function Begin() As Thread
+        Dim t As New Thread(Sub()
+                                For Each a As Action In work.GetConsumingEnumerable()
+                                    a()
+                                Next
+                            End Sub)
+        t.IsBackground = True
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+        Return t
+    End Function
+
+    Sub Run(ByVal test As Action)
+        Dim err As ExceptionDispatchInfo = Nothing
+        Using done As New ManualResetEventSlim
+            work.Add(Sub()
+                         Try
+                             test()
+                         Catch ex As Exception
+                             err = ExceptionDispatchInfo.Capture(ex)
+                         Finally
+                             done.Set()
+                         End Try
+                     End Sub)
+            done.Wait()
+        End Using
+        If err IsNot Nothing Then err.Throw()
+    End Sub
+
+    Function Forms() As CalneNex.My.MyProject.MyForms
+        Return CalneNex.My.MyProject.Forms
+    End Function
+
+    Sub Pump(Optional ByVal ms As Integer = 300)
+        Dim until As Date = Now.AddMilliseconds(ms)
+        Do
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Loop While Now < until
+    End Sub
+
+    ''' <summary>
+    ''' A fresh sample game folder; returns its exe.
+    ''' </summary>
+    Function Game(Optional ByVal customNames As Boolean = False) As String
+        Return SampleGame.Write(Scratch(), customNames)
+    End Function
+
+    Function Scratch() As String
+        Dim d As String = Path.Combine(Path.GetTempPath(), "CalneNex.Tests", Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(d)
+        Return d
+    End Function
+
+    ''' <summary>
+    ''' Starts the main form as My.Application does, with config.ini naming the game exe and the
+    ''' last view.
+    ''' </summary>
+    Function Start(ByVal exePath As String, Optional ByVal view As String = "动画") As frmMain
+        Quit()
+        ini = Path.Combine(Scratch(), "config.ini")
+        writeinistring("PATH", "LORNENEX", exePath)
+        writeinistring("CONFIG", "LASTVIEW", view)
+        Forms.frmMain.Show()
+        Pump()
+        Return Forms.frmMain
+    End Function
+
+    Sub Quit()
+        If Forms.frmMain.Visible Then Forms.frmMain.Close()
+        Forms.frmMain.Dispose()
+        tmpEA = Nothing
+        tmp图像 = Nothing
+        tmp文字 = Nothing
+        tmp音乐 = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Runs act while a timer answers the modal windows it opens: respond gets each one (a message
+    ''' box is closed when respond is Nothing). Returns the message texts seen, one a line.
+    ''' </summary>
+    Function Answer(ByVal act As Action, Optional ByVal respond As Action(Of Form) = Nothing) As String
+        Dim seen As New Text.StringBuilder
+        Dim t As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms
+                                   If f.Modal AndAlso f.Visible Then
+                                       Dim msg As Reflection.FieldInfo = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                       If msg IsNot Nothing Then
+                                           seen.AppendLine(msg.GetValue(f))
+                                           f.Close()
+                                       ElseIf respond IsNot Nothing Then
+                                           respond(f)
+                                       Else
+                                           f.Close()
+                                       End If
+                                       Exit For
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            act()
+            Pump()
+        Finally
+            t.Stop()
+        End Try
+        Return seen.ToString
+    End Function
+
+End Module
