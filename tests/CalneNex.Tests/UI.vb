@@ -3,6 +3,8 @@ Imports System.Runtime.ExceptionServices
 Imports System.Threading
 Imports CalneNex
 
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Runs the program's forms on one thread, as the program itself does: VB's default form
 ''' instances (My.Forms) belong to the thread that made them.
