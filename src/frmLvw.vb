@@ -84,9 +84,9 @@ Partial Friend Class frmLvw
                             ' EVA.Item for reads and save.
                             ts(i).Name = .tag
                         Else
-                            ' Non-EA entries show zero counts.
+                            ' Non-EA entries show zero counts, and their sizes, which Output reads.
                             ts(i) = New ListViewItem( _
-                                New String() {i, 0, 0, 0, 0, 0, mEA.说明(i)} _
+                                New String() {i, String.Format("{0:n0}", .srclen), String.Format("{0:n0}", .dstlen), 0, 0, 0, mEA.说明(i)} _
                                 )
                             ts(i).Name = .tag
                         End If

@@ -84,6 +84,7 @@ Module UI
     Sub Quit()
         If Forms.frmMain.Visible Then Forms.frmMain.Close()
         Forms.frmMain.Dispose()
+        exe = Nothing
         tmpEA = Nothing
         tmp图像 = Nothing
         tmp文字 = Nothing
@@ -102,7 +103,7 @@ Module UI
                                    If f.Modal AndAlso f.Visible Then
                                        Dim msg As Reflection.FieldInfo = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                                        If msg IsNot Nothing Then
-                                           seen.AppendLine(msg.GetValue(f))
+                                           seen.Append(msg.GetValue(f) & vbLf)
                                            f.Close()
                                        ElseIf respond IsNot Nothing Then
                                            respond(f)
@@ -121,6 +122,26 @@ Module UI
             t.Stop()
         End Try
         Return seen.ToString
+    End Function
+
+    ''' <summary>
+    ''' Answers a file, folder or colour dialog with value, as if the user had picked it and pressed OK.
+    ''' </summary>
+    Function Pick(ByVal value As Object) As Action(Of Form)
+        Return Sub(f)
+                   Dim dlg As Object = f.GetType.GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
+                   If TypeOf dlg Is FileDialog Then
+                       Dim ctl = f.Controls.Cast(Of Control)()
+                       ctl.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = value
+                       ctl.OfType(Of Button).First(Function(c) c.Text = "Open" OrElse c.Text = "Save").PerformClick()
+                       Return
+                   ElseIf TypeOf dlg Is FolderBrowserDialog Then
+                       dlg.SelectedPath = value
+                   Else
+                       dlg.Color = value
+                   End If
+                   f.DialogResult = DialogResult.OK
+               End Sub
     End Function
 
 End Module

@@ -15,7 +15,7 @@ Public Class ViewTests
                    Assert.Matches("^0\|\d+\|212\|5\|2\|1\|剧本动画\|?$", Row(lvw.Items(0)))
                    Assert.Equal("开场动画", lvw.Items(3).SubItems(6).Text)
                    Assert.Equal("通关动画：拉斐尔·卡斯特", lvw.Items(4).SubItems(6).Text)
-                   Assert.Equal("11|0|0|0|0|0|通关动画：阿尔·罗德", Row(lvw.Items(11)))
+                   Assert.Equal("11|16|16|0|0|0|通关动画：阿尔·罗德", Row(lvw.Items(11)))
                    lvw.Items(4).SubItems(6).Text = "x"
                    UI.Forms.frmLvw.btn刷新.PerformClick()
                    Assert.Equal("通关动画：拉斐尔·卡斯特", UI.Forms.frmLvw.lvw.Items(4).SubItems(6).Text)
