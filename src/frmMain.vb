@@ -221,7 +221,7 @@ Class frmMain
                                                      .Title = "请指定大4MOD的exe文件..."
                                                      If .ShowDialog = System.Windows.Forms.DialogResult.OK Then
                                                          '比对选择了的exe文件是不是当前运行了的进程
-                                                         If Not String.Equals(.FileName, Process.GetCurrentProcess().MainModule.FileName, StringComparison.OrdinalIgnoreCase) Then
+                                                         If Not String.Equals(.FileName, Application.ExecutablePath, StringComparison.OrdinalIgnoreCase) Then
                                                              '写入INI
                                                              writeinistring("PATH", "LORNENEX", .FileName)
                                                              ' FindExe clicks btn路径 again if the chosen exe has
