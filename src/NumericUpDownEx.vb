@@ -16,6 +16,14 @@ Class NumericUpDownEx
         Me.Accelerations.Add(New NumericUpDownAcceleration(2, 10000000))
         Me.Accelerations.Add(New NumericUpDownAcceleration(2, 100000000))
     End Sub
+    ''' <summary>
+    ''' Ends the text box where the up-down buttons begin, so right-aligned text is not drawn under
+    ''' them (Mono lays the box out at full width).
+    ''' </summary>
+    Protected Overrides Sub OnLayout(e As LayoutEventArgs)
+        MyBase.OnLayout(e)
+        Controls(1).Width = Controls(0).Left
+    End Sub
     Protected Overrides Sub OnTextBoxTextChanged(source As Object, e As EventArgs)
         MyBase.OnTextBoxTextChanged(source, e)
         ' Clearing the box refills it with Minimum if positive, otherwise 0. ValidateEditText then

@@ -11,6 +11,7 @@ Public Class MainTests
                    Assert.True(f.Visible AndAlso f.IsHandleCreated, "shown")
                    Assert.True(m.btn刷新.Visible AndAlso m.btn保存.Visible, "buttons")
                    Assert.Equal({3D, 2D, 4D}, {f.num开场动画编号.Value, f.num剧本动画最大编号.Value, f.num通关动画起始编号.Value})
+                   Assert.True(UI.Ink(f.num开场动画编号) > 0, "the number is not seen")
                    Dim elsewhere As New TextBox
                    m.Controls.Add(elsewhere)
                    elsewhere.Focus()

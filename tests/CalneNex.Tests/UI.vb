@@ -125,6 +125,26 @@ Module UI
     End Function
 
     ''' <summary>
+    ''' The dark pixels that the screen shows in a control's text area (its left part, without the
+    ''' 18-pixel buttons of an up-down box): what a user sees written there.
+    ''' </summary>
+    Function Ink(ByVal c As Control) As Integer
+        Pump()
+        Dim r As Rectangle = c.RectangleToScreen(c.ClientRectangle)
+        Dim n As Integer = 0
+        Using bmp As New Bitmap(r.Width, r.Height), g As Graphics = Graphics.FromImage(bmp)
+            g.CopyFromScreen(r.Location, Point.Empty, r.Size)
+            For x As Integer = 0 To r.Width - 19
+                For y As Integer = 0 To r.Height - 1
+                    Dim p As Color = bmp.GetPixel(x, y)
+                    If CInt(p.R) + p.G + p.B < 200 Then n += 1
+                Next
+            Next
+        End Using
+        Return n
+    End Function
+
+    ''' <summary>
     ''' Answers a file, folder or colour dialog with value, as if the user had picked it and pressed OK.
     ''' </summary>
     Function Pick(ByVal value As Object) As Action(Of Form)
