@@ -8,10 +8,6 @@ Public Class EditTests
         Return mArray.ArraytoStr(itm.Tag)
     End Function
 
-    Private Shared Function Row(ByVal itm As ListViewItem) As String
-        Return String.Join("|", From s As ListViewItem.ListViewSubItem In itm.SubItems Select s.Text)
-    End Function
-
     <Fact>
     Sub ImageItemsSaveTheBytesOfEachType()
         UI.Run(Sub()
@@ -80,7 +76,7 @@ Public Class EditTests
                    Dim text() As Byte = Big5.GetBytes("第一行" & vbLf & "海風")
                    Assert.Equal(11, text.Length)
                    Assert.Equal("09 00 20 00 05 00 41 00 07 00 08 00 1E 00 03 00 28 00 15 00 F4 01 00 00 " & mArray.ArraytoStr(text) & " 00", Hex(f.lvw1.Items(0)))
-                   Assert.Equal("5~65|{X=7,Y=8}|30|第一行" & vbLf & "海风", Row(f.lvw1.Items(0)))
+                   Assert.Equal("5~65|{X=7,Y=8}|30|第一行" & vbLf & "海风", UI.Row(f.lvw1.Items(0)))
                    Assert.Equal("第一行" & vbCrLf & "海风", ed.txt.Text)
                    UI.Quit()
                End Sub)
@@ -96,7 +92,7 @@ Public Class EditTests
                    ed.cbo音乐.SelectedIndex = 4
                    ed.btn保存_音乐.PerformClick()
                    Assert.Equal("02 00 31 00 2C 01 06 00", Hex(f.lvw2.Items(0)))
-                   Assert.Equal("300|归航乐章4", Row(f.lvw2.Items(0)))
+                   Assert.Equal("300|归航乐章4", UI.Row(f.lvw2.Items(0)))
                    UI.Quit()
                End Sub)
     End Sub
@@ -109,27 +105,27 @@ Public Class EditTests
                    Assert.Equal("未发现任何改动！" & vbLf, UI.Answer(Sub() f.btn保存.PerformClick()))
                    f.btn添加.PerformButtonClick()
                    Assert.Equal(1, f.lvw0.SelectedIndices(0))
-                   Assert.Equal("N/A|-1|N/A", Row(f.lvw0.Items(1)))
+                   Assert.Equal("N/A|-1|N/A", UI.Row(f.lvw0.Items(1)))
                    f.mnu插入.PerformClick()
                    Assert.Equal(1, f.lvw0.SelectedIndices(0))
                    Assert.Equal(7, f.lvw0.Items.Count)
                    f.btn删除.PerformClick()
                    f.btn删除.PerformClick()
-                   Assert.Equal("设定CGⅠ|-1|CG#5", Row(f.lvw0.SelectedItems(0)))
+                   Assert.Equal("设定CGⅠ|-1|CG#5", UI.Row(f.lvw0.SelectedItems(0)))
                    f.btn复制.PerformClick()
                    f.lvw0.Items(4).Selected = True
                    f.btn粘贴.PerformClick()
                    Assert.Equal("02 00 02 00 FF FF 05 00", Hex(f.lvw0.Items(4)))
                    f.tab.SelectedIndex = 2
                    f.btn添加.PerformButtonClick()
-                   Assert.Equal("0|海风乐章0", Row(f.lvw2.Items(1)))
+                   Assert.Equal("0|海风乐章0", UI.Row(f.lvw2.Items(1)))
                    f.tab.SelectedIndex = 1
                    f.lvw1.Items(0).Selected = True
                    f.btn删除.PerformClick()
                    Assert.Equal("Item0保存完毕！" & vbLf, UI.Answer(Sub() f.btn保存.PerformClick()))
                    Dim saved As New cEA(entry.Tag)
                    Assert.Equal({5US, 1US, 2US}, saved.itemcount.Take(3).ToArray)
-                   Assert.Equal("0|" & CType(entry.Tag, Byte()).Length & "|" & CType(entry.Tag, Byte()).Length & "|5|1|2|剧本动画", Row(entry))
+                   Assert.Equal("0|" & CType(entry.Tag, Byte()).Length & "|" & CType(entry.Tag, Byte()).Length & "|5|1|2|剧本动画", UI.Row(entry))
                    Assert.Equal("未发现任何改动！" & vbLf, UI.Answer(Sub() f.btn保存.PerformClick()))
                    UI.Quit()
                End Sub)
@@ -145,7 +141,7 @@ Public Class EditTests
                    Dim before() As Byte = File.ReadAllBytes(eva)
                    Assert.Equal("未发现EVA.dk4有任何改动！" & vbLf, UI.Answer(Sub() f.btn保存.PerformClick()))
                    f.btn添加.PerformButtonClick()
-                   Assert.Equal("1|32|32|0|0|0|剧本动画", Row(f.lvw.Items(1)))
+                   Assert.Equal("1|32|32|0|0|0|剧本动画", UI.Row(f.lvw.Items(1)))
                    Assert.Equal("开场动画", f.lvw.Items(3).SubItems(6).Text)
                    Assert.Equal("2", f.lvw.Items(2).Text)
                    Assert.Equal("12", f.lvw.Items(12).Text)
@@ -155,19 +151,19 @@ Public Class EditTests
                    Assert.Equal("5", f.lvw.Items(5).Text)
                    f.btn删除.PerformClick()
                    f.btn删除.PerformClick()
-                   Assert.Equal("1|134|208|4|1|2|剧本动画", Row(f.lvw.SelectedItems(0)))
+                   Assert.Equal("1|134|208|4|1|2|剧本动画", UI.Row(f.lvw.SelectedItems(0)))
                    f.lvw.Items(0).Selected = True
                    f.btn复制.PerformClick()
                    f.lvw.Items(2).Selected = True
                    f.btn粘贴.PerformClick()
-                   Assert.Equal("2|162|212|5|2|1|剧本动画", Row(f.lvw.Items(2)))
-                   Dim rows = (From i As ListViewItem In f.lvw.Items Select Row(i)).ToArray
+                   Assert.Equal("2|162|212|5|2|1|剧本动画", UI.Row(f.lvw.Items(2)))
+                   Dim rows = (From i As ListViewItem In f.lvw.Items Select UI.Row(i)).ToArray
                    Assert.Equal("EVA.dk4保存完毕！" & vbLf, UI.Answer(Sub() f.btn保存.PerformClick()))
                    Assert.NotEqual(before, File.ReadAllBytes(eva))
-                   Assert.Equal(rows, (From i As ListViewItem In UI.Forms.frmLvw.lvw.Items Select Row(i)).ToArray)
+                   Assert.Equal(rows, (From i As ListViewItem In UI.Forms.frmLvw.lvw.Items Select UI.Row(i)).ToArray)
                    Assert.Equal(UI.Forms.frmLvw.lvw.Items(0).Name, "0")
                    UI.Forms.frmLvw.lvw.Items(2).Selected = True
-                   Assert.Equal("设定单色|-1|ff336699", Row(UI.Forms.frmLvw动画.lvw0.Items(0)))
+                   Assert.Equal("设定单色|-1|ff336699", UI.Row(UI.Forms.frmLvw动画.lvw0.Items(0)))
                    UI.Quit()
                End Sub)
     End Sub
@@ -187,10 +183,10 @@ Public Class EditTests
                    Assert.Equal("当前项导出完毕！" & vbLf, UI.Answer(Sub() f.mnu导出当前项.PerformClick(), UI.Pick(one)))
                    Assert.Equal(EVA.Item(1).解压后数据, File.ReadAllBytes(one))
                    Assert.Equal("动画格式导入完毕！" & vbLf, UI.Answer(Sub() f.btn导入.PerformClick(), UI.Pick(Path.Combine(dir, "3.dat"))))
-                   Assert.Equal("1|80|80|1|1|1|剧本动画", Row(f.lvw.Items(1)))
-                   Assert.Equal("设定CGⅠ|-1|CG#10", Row(UI.Forms.frmLvw动画.lvw0.Items(0)))
+                   Assert.Equal("1|80|80|1|1|1|剧本动画", UI.Row(f.lvw.Items(1)))
+                   Assert.Equal("设定CGⅠ|-1|CG#10", UI.Row(UI.Forms.frmLvw动画.lvw0.Items(0)))
                    Assert.Equal("格式不对！" & vbLf, UI.Answer(Sub() f.btn导入.PerformClick(), UI.Pick(Path.Combine(dir, "11.dat"))))
-                   Assert.Equal("1|80|80|1|1|1|剧本动画", Row(f.lvw.Items(1)))
+                   Assert.Equal("1|80|80|1|1|1|剧本动画", UI.Row(f.lvw.Items(1)))
                    UI.Quit()
                End Sub)
     End Sub

@@ -46,6 +46,13 @@ Module UI
         Return CalneNex.My.MyProject.Forms
     End Function
 
+    ''' <summary>
+    ''' A list row as its texts joined by "|".
+    ''' </summary>
+    Function Row(ByVal itm As ListViewItem) As String
+        Return String.Join("|", From s As ListViewItem.ListViewSubItem In itm.SubItems Select s.Text)
+    End Function
+
     Sub Pump(Optional ByVal ms As Integer = 300)
         Dim until As Date = Now.AddMilliseconds(ms)
         Do

@@ -2,20 +2,16 @@ Imports CalneNex
 
 Public Class ViewTests
 
-    Private Shared Function Row(ByVal itm As ListViewItem) As String
-        Return String.Join("|", From s As ListViewItem.ListViewSubItem In itm.SubItems Select s.Text)
-    End Function
-
     <Fact>
     Sub ListsEveryAnimationAndRefreshes()
         UI.Run(Sub()
                    UI.Start(UI.Game())
                    Dim lvw As ListViewEx = UI.Forms.frmLvw.lvw
                    Assert.Equal(12, lvw.Items.Count)
-                   Assert.Matches("^0\|\d+\|212\|5\|2\|1\|剧本动画\|?$", Row(lvw.Items(0)))
+                   Assert.Matches("^0\|\d+\|212\|5\|2\|1\|剧本动画\|?$", UI.Row(lvw.Items(0)))
                    Assert.Equal("开场动画", lvw.Items(3).SubItems(6).Text)
                    Assert.Equal("通关动画：拉斐尔·卡斯特", lvw.Items(4).SubItems(6).Text)
-                   Assert.Equal("11|16|16|0|0|0|通关动画：阿尔·罗德", Row(lvw.Items(11)))
+                   Assert.Equal("11|16|16|0|0|0|通关动画：阿尔·罗德", UI.Row(lvw.Items(11)))
                    lvw.Items(4).SubItems(6).Text = "x"
                    UI.Forms.frmLvw.btn刷新.PerformClick()
                    Assert.Equal("通关动画：拉斐尔·卡斯特", UI.Forms.frmLvw.lvw.Items(4).SubItems(6).Text)
@@ -33,16 +29,16 @@ Public Class ViewTests
                    Dim f As frmLvw动画 = UI.Forms.frmLvw动画, ed As frm动画 = UI.Forms.frm动画
                    Assert.Equal({"设定单色|-1|ff336699", "设定CGⅠ|-1|CG#5", "绘制单色|0~60|@{X=0,Y=0,Width=600,Height=440}",
                                  "绘制CGⅠ|60~120|{X=0,Y=0,Width=32,Height=24}", "绘制文字|120~180|"},
-                                 (From i As ListViewItem In f.lvw0.Items Select Row(i)).ToArray)
-                   Assert.Equal("0~90|{X=40,Y=400}|24|第一行" & vbLf & "第二行", Row(f.lvw1.Items(0)))
-                   Assert.Equal("90~180|{X=60,Y=420}|24|舰队出航", Row(f.lvw1.Items(1)))
-                   Assert.Equal("0|港湾乐章1", Row(f.lvw2.Items(0)))
+                                 (From i As ListViewItem In f.lvw0.Items Select UI.Row(i)).ToArray)
+                   Assert.Equal("0~90|{X=40,Y=400}|24|第一行" & vbLf & "第二行", UI.Row(f.lvw1.Items(0)))
+                   Assert.Equal("90~180|{X=60,Y=420}|24|舰队出航", UI.Row(f.lvw1.Items(1)))
+                   Assert.Equal("0|港湾乐章1", UI.Row(f.lvw2.Items(0)))
                    Assert.Equal(1, ed.cbo.SelectedIndex)
                    Assert.Equal("ff336699", ed.btn单色.Text)
 
                    UI.Forms.frmLvw.lvw.Items(1).Selected = True
-                   Assert.Equal({"-1|黎明乐章3", "200|远洋乐章23"}, (From i As ListViewItem In f.lvw2.Items Select Row(i)).ToArray)
-                   Assert.Equal("-1|{X=0,Y=0}|24|无尽", Row(f.lvw1.Items(0)))
+                   Assert.Equal({"-1|黎明乐章3", "200|远洋乐章23"}, (From i As ListViewItem In f.lvw2.Items Select UI.Row(i)).ToArray)
+                   Assert.Equal("-1|{X=0,Y=0}|24|无尽", UI.Row(f.lvw1.Items(0)))
                    f.tab.SelectedIndex = 1
                    Assert.True(ed.pnl1.Visible)
                    Assert.False(ed.pnl0.Visible)
