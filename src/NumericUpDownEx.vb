@@ -24,6 +24,18 @@ Class NumericUpDownEx
         MyBase.OnLayout(e)
         Controls(1).Width = Controls(0).Left
     End Sub
+    ''' <summary>
+    ''' A click on the arrows focuses the box first, as on Windows (Mono's arrows leave the focus
+    ''' where it was), so handlers that write only while Focused see the user's change.
+    ''' </summary>
+    Public Overrides Sub UpButton()
+        Me.Focus()
+        MyBase.UpButton()
+    End Sub
+    Public Overrides Sub DownButton()
+        Me.Focus()
+        MyBase.DownButton()
+    End Sub
     Protected Overrides Sub OnTextBoxTextChanged(source As Object, e As EventArgs)
         MyBase.OnTextBoxTextChanged(source, e)
         ' Clearing the box refills it with Minimum if positive, otherwise 0. ValidateEditText then

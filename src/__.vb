@@ -1,13 +1,17 @@
 Imports System.IO
 Partial Friend Class frmLvw动画
 
-    Private Sub frm_Load(ByVal sender As System.Windows.Forms.Form, ByVal e As System.EventArgs) Handles Me.Load
+    Public Sub New()
+        InitializeComponent()
+        ' Parented here, before it has a handle: under Mono, re-parenting in Load loses the handle.
         ' TopLevel must be False before the form can be parented to a panel. Windows Forms rejects
         ' a top-level control as a child.
         Me.TopLevel = False
         Me.Parent = frmLvw.split1.Panel2
         Me.Dock = DockStyle.Fill
-        Me.Show()
+    End Sub
+
+    Private Sub frm_Load(ByVal sender As System.Windows.Forms.Form, ByVal e As System.EventArgs) Handles Me.Load
         InitializeControl()
     End Sub
 

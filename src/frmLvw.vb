@@ -2,13 +2,16 @@ Partial Friend Class frmLvw
 
 #Region " 窗体 "
 
-    Private Sub frm_Load(ByVal sender As System.Windows.Forms.Form, ByVal e As System.EventArgs) Handles MyBase.Load
+    Public Sub New()
+        InitializeComponent()
+        ' Parented here, before it has a handle: under Mono, re-parenting in Load loses the handle.
         ' A form must stop being top-level before it can be placed inside another control.
         Me.TopLevel = False
         Me.Parent = frmMain.pnl
         Me.Dock = DockStyle.Fill
-        Me.Show()
+    End Sub
 
+    Private Sub frm_Load(ByVal sender As System.Windows.Forms.Form, ByVal e As System.EventArgs) Handles MyBase.Load
         InitializeControl()
     End Sub
 

@@ -1,12 +1,16 @@
 Partial Friend Class frm扩展
 
-    Private Sub frm_Load(ByVal sender As System.Windows.Forms.Form, ByVal e As System.EventArgs) Handles Me.Load
+    Public Sub New()
+        InitializeComponent()
+        ' Parented here, before it has a handle: under Mono, re-parenting in Load loses the handle.
         Me.TopLevel = False
         ' TopLevel has to be False before Parent is set, because a top-level form cannot be added
         ' as a child control.
         Me.Parent = frmMain.pnl
         Me.Dock = DockStyle.Fill
-        Me.Show()
+    End Sub
+
+    Private Sub frm_Load(ByVal sender As System.Windows.Forms.Form, ByVal e As System.EventArgs) Handles Me.Load
         tip = New ToolTip()
     End Sub
 

@@ -3,13 +3,14 @@ Friend Class frm动画
 
 #Region "窗体控件"
 #Region "窗体"
-    Private Sub frm_Load(ByVal sender As System.Windows.Forms.Form, ByVal e As EventArgs) Handles Me.Load
+    Public Sub New()
+        InitializeComponent()
+        ' Parented here, before it has a handle: under Mono, re-parenting in Load loses the handle.
         ' A form must stop being top-level before it can be placed inside another control. Setting
         ' Parent first would throw.
         Me.TopLevel = False
         Me.Parent = frmLvw.split0.Panel2
         Me.Dock = DockStyle.Fill
-        Me.Show()
     End Sub
 #End Region
 

@@ -20,6 +20,13 @@ Public Class MainTests
                    f.num开场动画编号.Value = 6
                    Assert.Equal(7D, f.num通关动画起始编号.Value)
                    Assert.Equal(3, exe.ReadSByte(&HB2474))
+                   ' Mono's arrows, pressed and released at the up arrow, focus the box as on Windows.
+                   Dim arrows As Control = f.num开场动画编号.Controls(0)
+                   Dim up As New MouseEventArgs(MouseButtons.Left, 1, arrows.Width \ 2, 2, 0)
+                   For Each handler As String In {"OnMouseDown", "OnMouseUp"}
+                       GetType(Control).GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(arrows, {up})
+                   Next
+                   Assert.Equal({7, 8}, {exe.ReadSByte(&HB2474), exe.ReadSByte(&H5FED4)})
                    f.num开场动画编号.Focus()
                    Assert.True(f.num开场动画编号.Focused, "focused")
                    f.num开场动画编号.Value = 5
@@ -32,6 +39,28 @@ Public Class MainTests
                    m.obj动画.PerformClick()
                    Assert.False(m.btn刷新.Visible OrElse m.btn保存.Visible)
                    UI.Quit()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Sub SwitchingViewsShowsTheClickedViewOnScreen()
+        UI.Run(Sub()
+                   ' A spot of the input picture: the first entry's solid colour while the 动画 view shows.
+                   Dim spot As Point, colour As Color
+                   For Each first As String In {"动画", "扩展"}
+                       Dim m As frmMain = UI.Start(UI.Game(), first)
+                       Dim other As String = If(first = "动画", "扩展", "动画"), clicked As String = ""
+                       For Each view As String In {first, other, first, other}
+                           clicked &= " → " & view
+                           If view <> SelectedObject Then CType(m.tool.Items("obj" & view), ToolStripButton).PerformClick()
+                           If view = "动画" AndAlso spot.IsEmpty Then
+                               spot = UI.Forms.frm动画.pic输入.PointToScreen(New Point(50, 50))
+                               colour = CType(UI.Forms.frm动画.pic输入.Image, Bitmap).GetPixel(50, 50)
+                           End If
+                           Assert.True((UI.Pixel(spot).ToArgb = colour.ToArgb) = (view = "动画"), view & " is not on screen after" & clicked)
+                       Next
+                       UI.Quit()
+                   Next
                End Sub)
     End Sub
 

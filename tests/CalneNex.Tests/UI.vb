@@ -152,6 +152,17 @@ Module UI
     End Function
 
     ''' <summary>
+    ''' The colour that the screen shows at p.
+    ''' </summary>
+    Function Pixel(ByVal p As Point) As Color
+        Pump()
+        Using bmp As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bmp)
+            g.CopyFromScreen(p, Point.Empty, bmp.Size)
+            Return bmp.GetPixel(0, 0)
+        End Using
+    End Function
+
+    ''' <summary>
     ''' Answers a file, folder or colour dialog with value, as if the user had picked it and pressed OK.
     ''' </summary>
     Function Pick(ByVal value As Object) As Action(Of Form)
