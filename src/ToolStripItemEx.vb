@@ -202,6 +202,14 @@ Friend Class ToolStripMediaPlayer : Inherits ToolStripControlHost
         End Set
     End Property
 
+    ''' <summary>
+    ''' Keeps the Size set on the item. Mono's host would take the hosted control's preferred size
+    ''' instead, which leaves the player too narrow for its buttons.
+    ''' </summary>
+    Public Overrides Function GetPreferredSize(constrainingSize As Size) As Size
+        Return Size
+    End Function
+
 End Class
 
 ''' <summary>
@@ -284,6 +292,14 @@ Friend Class ToolStripNumericUpDown : Inherits ToolStripControlHost
         MyBase.OnUnsubscribeControlEvents(c)
         RemoveHandler NumericUpDown.ValueChanged, AddressOf OnValueChanged
     End Sub
+
+    ''' <summary>
+    ''' Keeps the Size set on the item. Mono's host would take the hosted control's preferred size
+    ''' instead, which leaves no room for the number.
+    ''' </summary>
+    Public Overrides Function GetPreferredSize(constrainingSize As Size) As Size
+        Return Size
+    End Function
 
     Public Event ValueChanged As EventHandler
 

@@ -79,6 +79,25 @@ Public Class ViewTests
     End Sub
 
     <Fact>
+    Sub ToolStripEditorsKeepTheirSizeSoTheirValuesShowAndPlayTakesClicks()
+        UI.Run(Sub()
+                   UI.Start(UI.Game())
+                   Dim f As frmLvw动画 = UI.Forms.frmLvw动画, ed As frm动画 = UI.Forms.frm动画
+                   f.tab.SelectedIndex = 1
+                   f.lvw1.Items(0).Selected = True
+                   Assert.Equal(24D, ed.num字号.Value)
+                   Assert.True(UI.Ink(ed.num字号.NumericUpDown) > 0, "字号 shows no number")
+                   f.tab.SelectedIndex = 2
+                   f.lvw2.Items(0).Selected = True
+                   Assert.True(UI.Ink(ed.num时间轴.NumericUpDown) > 0, "时间轴 shows no number")
+                   Dim mp As MediaPlayer = ed.mp.MediaPlayer
+                   Dim middle As New Point(mp.btnPlay.Left + mp.btnPlay.Width \ 2, mp.btnPlay.Top + mp.btnPlay.Height \ 2)
+                   Assert.Same(mp.btnPlay, mp.GetChildAtPoint(middle))
+                   UI.Quit()
+               End Sub)
+    End Sub
+
+    <Fact>
     Sub EndingsNameTheCustomSailorsWhenTheExeSaysSo()
         UI.Run(Sub()
                    UI.Start(UI.Game(True))
