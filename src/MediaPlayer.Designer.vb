@@ -9,6 +9,8 @@ Partial Class MediaPlayer
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
+            ' The shared "music" alias is closed, so nothing plays on after the player is gone.
+            If disposing Then mciSendString("close music", "", 0, 0)
         Finally
             MyBase.Dispose(disposing)
         End Try

@@ -10,13 +10,13 @@ Class MediaPlayer
         End Get
         Set(ByVal value As String)
             _music = value
-            ' An empty path only clears the length. A new path first closes the shared "music"
-            ' alias, because MCI cannot open an alias that is already in use.
+            ' Any change first closes the shared "music" alias, so nothing plays on, and MCI cannot
+            ' open an alias that is already in use. An empty path then only clears the length.
+            ClosePlay()
             If _music = "" Then
                 prg.Maximum = 0
                 UpdateView()
             Else
-                ClosePlay()
                 Initialize()
             End If
         End Set
@@ -69,12 +69,13 @@ Class MediaPlayer
         mciSendString(mciCommands_open, "", 0, 0)
 
         ' MCI writes the reply as text into a null-filled buffer, so the text ends at the first
-        ' Chr(0). UpdateView treats the value as milliseconds.
+        ' Chr(0). UpdateView treats the value as milliseconds. A file that MCI cannot open leaves
+        ' the reply empty, which Val reads as a length of 0.
         mciCommands_length = StrDup(255, Chr(0))
         mciSendString("status music length", mciCommands_length, 255, 0)
         mciCommands_length = mciCommands_length.Substring(0, mciCommands_length.IndexOf(Chr(0)))
 
-        prg.Maximum = mciCommands_length
+        prg.Maximum = Val(mciCommands_length)
         UpdateView()
     End Sub
     Public Sub Play()

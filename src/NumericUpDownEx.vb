@@ -38,16 +38,16 @@ Class NumericUpDownEx
     End Sub
     Protected Overrides Sub OnTextBoxTextChanged(source As Object, e As EventArgs)
         MyBase.OnTextBoxTextChanged(source, e)
-        ' Clearing the box refills it with Minimum if positive, otherwise 0. ValidateEditText then
-        ' commits it, so the text is never left empty.
-        If Me.Text.Length = 0 Then
-            If Me.Minimum > 0 Then
-                Me.Text = Me.Minimum
-            Else
-                Me.Text = 0
-            End If
+        ' Text that is already a value within Minimum..Maximum is committed at once. Partial input,
+        ' such as a cleared box or a first digit below Minimum, stays as typed until the box is
+        ' validated, so a number can be typed digit by digit. The caret keeps its distance from the
+        ' end, so a digit typed after "1234" became "1,234" still goes to the end.
+        If IsNumeric(Me.Text) AndAlso Me.Text >= Me.Minimum AndAlso Me.Text <= Me.Maximum Then
+            Dim box As TextBox = Controls(1)
+            Dim fromEnd As Integer = box.TextLength - box.SelectionStart
+            Me.ValidateEditText()
+            box.SelectionStart = Math.Max(0, box.TextLength - fromEnd)
         End If
-        Me.ValidateEditText()
     End Sub
     ''' <summary>
     ''' Clamps to Minimum/Maximum instead of letting the base setter throw. This applies only when

@@ -43,15 +43,17 @@ Class PictureBoxEx
                     ' sibling's coordinates to crop its snapshot.
                     Dim clipRectangle As Rectangle = Rectangle.Intersect(c.Bounds, Me.Bounds)
                     clipRectangle.Offset(-c.Left, -c.Top)
-                    Dim bmp As New Bitmap(c.Width, c.Height)
-                    c.DrawToBitmap(bmp, New Rectangle(0, 0, c.Width, c.Height))
-                    bmp = bmp.Clone(clipRectangle, PixelFormat.DontCare)
+                    Dim full As New Bitmap(c.Width, c.Height)
+                    c.DrawToBitmap(full, New Rectangle(0, 0, c.Width, c.Height))
+                    Dim bmp As Bitmap = full.Clone(clipRectangle, PixelFormat.DontCare)
+                    full.Dispose()
                     ' The same overlap is then shifted into this control's coordinates as the
                     ' drawing target.
                     clipRectangle = Rectangle.Intersect(c.Bounds, Me.Bounds)
                     clipRectangle.Offset(-Me.Left, -Me.Top)
 
                     g.DrawImage(bmp, clipRectangle, 0, 0, clipRectangle.Width, clipRectangle.Height, GraphicsUnit.Pixel, mBitmap.半透明)
+                    bmp.Dispose()
 
                     If Me.BackgroundImage IsNot Nothing Then
                         ' Centred, e.g. a 40x20 image in a 100x80 control is placed at (30,30).
@@ -62,7 +64,9 @@ Class PictureBoxEx
                     End If
                     ' Filled last, so BackColor covers both the sibling and the background image
                     ' in the overlap; they show through only if BackColor has alpha.
-                    g.FillRectangle(New System.Drawing.SolidBrush(Me.BackColor), clipRectangle)
+                    Using br As New System.Drawing.SolidBrush(Me.BackColor)
+                        g.FillRectangle(br, clipRectangle)
+                    End Using
                 End If
             Next
         End If

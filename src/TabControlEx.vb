@@ -20,9 +20,11 @@ Class TabControlEx
         If (e.State And DrawItemState.Selected) Then
             Dim SolidBrush As New SolidBrush(Color.FromArgb(41, 57, 85))
             e.Graphics.FillRectangle(SolidBrush, k)
+            SolidBrush.Dispose()
             e.Graphics.DrawString(TabPages(e.Index).Text, Font, Brushes.White, k, myString)
         Else
             e.Graphics.DrawString(TabPages(e.Index).Text, Font, Brushes.Black, k, myString)
         End If
+        myString.Dispose()
     End Sub
 End Class

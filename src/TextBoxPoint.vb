@@ -32,10 +32,12 @@ Friend Class TextBoxPoint
             Return r
         End Get
         Set(ByVal value As Point)
-            ' Writing the point always raises PointChanged, which refreshes the text, even when
-            ' the point is unchanged.
+            ' Writing the point always raises PointChanged once, which refreshes the text, even when
+            ' the point is unchanged. The fields' own ValueChanged is not written back meanwhile.
+            setting = True
             numX.Value = value.X
             numY.Value = value.Y
+            setting = False
             RaiseEvent PointChanged(Me, New System.EventArgs())
         End Set
     End Property
@@ -69,12 +71,14 @@ Friend Class TextBoxPoint
         mnu.Show(Me, 0, Me.Height)
     End Sub
 
+    Private setting As Boolean     ' True while 坐标 writes the fields
+
     ''' <summary>
     ''' Any field change is written back through 坐标 so that PointChanged fires and the text follows
     ''' the menu.
     ''' </summary>
     Private Sub num_ValueChanged(ByVal sender As CalneNex.ToolStripLabelNumericUpDown, ByVal e As System.EventArgs) Handles numX.ValueChanged, numY.ValueChanged
-        坐标 = New Point(numX.Value, numY.Value)
+        If Not setting Then 坐标 = New Point(numX.Value, numY.Value)
     End Sub
 
     '=======================================================

@@ -9,7 +9,7 @@ Friend Class ToolStripButtonEx : Inherits ToolStripButton
         ' Width and height are reduced by 1 because DrawRectangle's outline reaches x + width. For
         ' example, a 16-pixel-wide area would otherwise get its right edge drawn at pixel 16, just
         ' outside it.
-        Dim r As New Rectangle(0, 0, e.ClipRectangle.Width - 1, e.ClipRectangle.Height - 1)
+        Dim r As New Rectangle(0, 0, Width - 1, Height - 1)
 
         Dim p As Pen
         ' Bounds is in the parent's coordinates, so the screen mouse position is mapped into the
@@ -21,6 +21,7 @@ Friend Class ToolStripButtonEx : Inherits ToolStripButton
         End If
 
         e.Graphics.DrawRectangle(p, r)
+        p.Dispose()
     End Sub
 End Class
 

@@ -138,11 +138,12 @@ Partial Friend Class frmLvw动画
             ItemLoaded()
             Dim lvw As ListViewEx = TryCast(tab.SelectedTab.Controls.Item(0), ListViewEx)
             ' Selecting item 0 above raises ItemSelected, which updates the buttons and panel. An
-            ' empty tab raises nothing, so it is handled here.
-            If lvw.Items.Count = 0 Then
-                ItemSelectionCleared()
-                frm动画.GetInfo(lvw)
-            End If
+            ' empty tab raises nothing, so the buttons of the current one and the panel of every
+            ' empty one are cleared here.
+            If lvw.Items.Count = 0 Then ItemSelectionCleared()
+            For Each lvwTab As ListViewEx In {lvw0, lvw1, lvw2}
+                If lvwTab.Items.Count = 0 Then frm动画.GetInfo(lvwTab)
+            Next
         Else
             With lvw0
                 .Items.Clear()

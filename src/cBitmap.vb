@@ -17,6 +17,7 @@ Class cBitmap
         g.DrawImage(边框(1), 624, 16)
         g.DrawImage(边框(2), 0, 0)
         g.DrawImage(边框(3), 0, 464)
+        g.Dispose()
         Return bmpFrame
     End Function
 
@@ -50,7 +51,9 @@ Class cBitmap
         Dim bmpFrame As New Bitmap(640, 480)
         Dim g As Graphics = Graphics.FromImage(bmpFrame)
         Dim SolidBr As New SolidBrush(v)
-        g.FillRectangle(New SolidBrush(v), g.ClipBounds)
+        g.FillRectangle(SolidBr, g.ClipBounds)
+        SolidBr.Dispose()
+        g.Dispose()
         Return bmpFrame
     End Function
 End Class

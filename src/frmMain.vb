@@ -217,7 +217,8 @@ Class frmMain
                                                  Dim ofd As New OpenFileDialog
                                                  With ofd
                                                      .Filter = "exe文件|*.exe"
-                                                     .InitialDirectory = GamePath
+                                                     ' The dialog starts in the stored exe's folder.
+                                                     If GamePath <> "" Then .InitialDirectory = Path.GetDirectoryName(GamePath)
                                                      .Title = "请指定大4MOD的exe文件..."
                                                      If .ShowDialog = System.Windows.Forms.DialogResult.OK Then
                                                          '比对选择了的exe文件是不是当前运行了的进程
@@ -242,9 +243,9 @@ Class frmMain
             '判断DK4MOD是否仍在运行中
             Dim srv() As Process = Process.GetProcessesByName(System.IO.Path.GetFileNameWithoutExtension(GamePath))
 
-            ' Only the first process with the exe's base name is checked, and it blocks saving
-            ' only if its full path matches GamePath, ignoring case.
-            If srv.Length > 0 AndAlso String.Equals(srv(0).MainModule.FileName, GamePath, StringComparison.OrdinalIgnoreCase) Then
+            ' Any process with the exe's base name blocks saving if its full path matches GamePath,
+            ' ignoring case.
+            If Array.Exists(srv, Function(p) String.Equals(p.MainModule.FileName, GamePath, StringComparison.OrdinalIgnoreCase)) Then
                 Dim msg As String
                 msg = New FileInfo(GamePath).Name & "正在运行中，" & vbCrLf
                 msg &= "保存前请先退出游戏。"
@@ -278,7 +279,7 @@ Class frmMain
             Dim sfd As New SaveFileDialog
             With sfd
                 .Filter = "exe文件|*.exe"
-                .InitialDirectory = GamePath
+                If GamePath <> "" Then .InitialDirectory = Path.GetDirectoryName(GamePath)
                 If .ShowDialog = System.Windows.Forms.DialogResult.OK Then
                     '保存文件
                     File.WriteAllBytes(.FileName, exe.ToArray)

@@ -260,6 +260,7 @@ Friend Class frm动画
                     frmMain.ShowImageInfo(pic输入.Image)
                     pic输入RectⅠ.Visible = False
                     pic输入RectⅡ.Visible = False
+                    pic输出Rect.Visible = False
                     pic输出RectⅠ.Visible = False
                     pic输出RectⅡ.Visible = False
                 End If

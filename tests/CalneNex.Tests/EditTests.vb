@@ -93,6 +93,14 @@ Public Class EditTests
                    ed.btn保存_音乐.PerformClick()
                    Assert.Equal("02 00 31 00 2C 01 06 00", Hex(f.lvw2.Items(0)))
                    Assert.Equal("300|归航乐章4", UI.Row(f.lvw2.Items(0)))
+                   ' Typed digit by digit, 12345 is taken as typed, though 1234 shows as 1,234 on the way.
+                   Dim box As TextBox = ed.num时间轴.NumericUpDown.Controls(1)
+                   box.SelectAll()
+                   For Each key As String In {"1", "2", "3", "4", "5"}
+                       box.SelectedText = key
+                   Next
+                   ed.btn保存_音乐.PerformClick()
+                   Assert.Equal("12345|归航乐章4", UI.Row(f.lvw2.Items(0)))
                    UI.Quit()
                End Sub)
     End Sub

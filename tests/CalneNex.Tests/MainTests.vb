@@ -31,6 +31,13 @@ Public Class MainTests
                    Assert.True(f.num开场动画编号.Focused, "focused")
                    f.num开场动画编号.Value = 5
                    Assert.Equal({5, 6}, {exe.ReadSByte(&HB2474), exe.ReadSByte(&H5FED4)})
+                   ' Cleared and typed digit by digit, 12 is taken as typed.
+                   Dim box As TextBox = f.num开场动画编号.Controls(1)
+                   box.SelectAll()
+                   For Each key As String In {"", "1", "2"}
+                       box.SelectedText = key
+                   Next
+                   Assert.Equal({12, 13}, {exe.ReadSByte(&HB2474), exe.ReadSByte(&H5FED4)})
                    Dim tip As ToolTip = GetType(frm扩展).GetField("tip", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
                    GetType(Control).GetMethod("OnMouseEnter", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.lbl开场动画编号, {EventArgs.Empty})
                    Dim shown As Control = GetType(ToolTip).GetField("tooltip_window", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(tip)

@@ -95,6 +95,24 @@ Public Class PlayerTests
     End Sub
 
     <Fact>
+    Sub NoMusicOrAnUnreadableTrackStopsAndShowsNoLength()
+        UI.Run(Sub()
+                   Dim mp As MediaPlayer = Player(25)
+                   mp.btnPlay.PerformClick()
+                   UI.Pump(300)
+                   mp.Music = ""
+                   UI.Pump(300)
+                   Assert.Equal("stopped", mp.Mode)
+                   Assert.Equal("00:00:00.000", mp.lbl.Text)
+                   File.Delete(Path.Combine(Path.GetDirectoryName(GamePath), "Sound", "Track05.mp3"))
+                   UI.Forms.frm动画.cbo音乐.SelectedIndex = 3
+                   Assert.Equal(0, mp.prg.Maximum)
+                   Assert.Equal("00:00:00.000", mp.lbl.Text)
+                   UI.Quit()
+               End Sub)
+    End Sub
+
+    <Fact>
     Sub TimesShowAsHoursToMillisecondsAndSeeksStayInRange()
         UI.Run(Sub()
                    Dim mp As MediaPlayer = Player(25)

@@ -48,6 +48,11 @@ Public Class ViewTests
                    Assert.True(ed.pnl2.Visible)
                    Assert.Equal(3, ed.cbo音乐.SelectedIndex)
                    Assert.Equal(65535D, ed.num时间轴.Value)
+                   ' A record without texts leaves the 文字 panel empty, not showing the last record's.
+                   UI.Forms.frmLvw.lvw.Items(2).Selected = True
+                   f.tab.SelectedIndex = 1
+                   Assert.Equal("", ed.txt.Text)
+                   Assert.False(ed.btn保存_文字.Enabled)
                    UI.Quit()
                End Sub)
     End Sub
