@@ -83,7 +83,6 @@ Friend Class cEA
                         ' forces full opacity whatever that byte holds.
                         Dim c As Color = Color.FromArgb(BitConverter.ToInt32(b, 8))
                         单色 = Color.FromArgb(c.R, c.G, c.B)
-                    Case Else
                 End Select
             End Get
         End Property
@@ -370,8 +369,6 @@ Friend Class cLs
         ' Returns Nothing for an index at or beyond itemcount.
         If i < itemcount Then
             Item = New LsItem(Me, i)
-        Else
-
         End If
     End Function
     Class LsItem
@@ -385,14 +382,13 @@ Friend Class cLs
         ''' </summary>
         Sub New(ByVal Ls As cLs, ByVal i As Integer)
             Me.Ls = Ls
-            Dim b As Object = Ls.b.Clone
             tag = i
             Dim o(3) As Byte
-            Array.Copy(b, 272 + 12 * i, o, 0, 4)
+            Array.Copy(Ls.b, 272 + 12 * i, o, 0, 4)
             srclen = (CInt(o(0)) << 24) + (CInt(o(1)) << 16) + (CInt(o(2)) << 8) + o(3)
-            Array.Copy(b, 276 + 12 * i, o, 0, 4)
+            Array.Copy(Ls.b, 276 + 12 * i, o, 0, 4)
             dstlen = (CInt(o(0)) << 24) + (CInt(o(1)) << 16) + (CInt(o(2)) << 8) + o(3)
-            Array.Copy(b, 280 + 12 * i, o, 0, 4)
+            Array.Copy(Ls.b, 280 + 12 * i, o, 0, 4)
             offset = (CInt(o(0)) << 24) + (CInt(o(1)) << 16) + (CInt(o(2)) << 8) + o(3)
         End Sub
         Function 原始数据() As Byte()
@@ -582,7 +578,6 @@ Class c字符串
             ' Only 0..41 map to string IDs 4000..4041. Other values return Nothing.
             Case 0 To 41
                 Return 字符串(4000 + i)
-            Case Else
         End Select
     End Function
 End Class
@@ -617,8 +612,6 @@ Class c扩展
                 ' indexes return 0.
                 Case 1 To 21
                     Return exe.ReadByte(&H473B0 + i - 1)
-                Case Else
-
             End Select
         End Get
     End Property

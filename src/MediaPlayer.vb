@@ -125,27 +125,21 @@ Class MediaPlayer
     ''' an MCI seek halts playback.
     ''' </summary>
     Public Sub Backward()
-        Dim i As Integer
         Select Case Mode
             Case "playing"
-                i = prg.Value - 5000
-                Seek(i)
+                Seek(prg.Value - 5000)
                 ResumePlay()
             Case "paused"
-                i = prg.Value - 5000
-                Seek(i)
+                Seek(prg.Value - 5000)
         End Select
     End Sub
     Public Sub Forward()
-        Dim i As Integer
         Select Case Mode
             Case "playing"
-                i = prg.Value + 5000
-                Seek(i)
+                Seek(prg.Value + 5000)
                 ResumePlay()
             Case "paused"
-                i = prg.Value + 5000
-                Seek(i)
+                Seek(prg.Value + 5000)
         End Select
     End Sub
     ''' <summary>

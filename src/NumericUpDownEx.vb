@@ -59,10 +59,9 @@ Class NumericUpDownEx
             Return MyBase.Value
         End Get
         Set(value As Decimal)
-            Dim d As Decimal = value
-            If d > Me.Maximum Then
+            If value > Me.Maximum Then
                 MyBase.Value = Me.Maximum
-            ElseIf d < Me.Minimum Then
+            ElseIf value < Me.Minimum Then
                 MyBase.Value = Me.Minimum
             Else
                 MyBase.Value = value

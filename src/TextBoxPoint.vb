@@ -28,8 +28,7 @@ Friend Class TextBoxPoint
 
     Public Property 坐标 As Point
         Get
-            Dim r As New Point(numX.Value, numY.Value)
-            Return r
+            Return New Point(numX.Value, numY.Value)
         End Get
         Set(ByVal value As Point)
             ' Writing the point always raises PointChanged once, which refreshes the text, even when

@@ -56,11 +56,10 @@ Partial Friend Class frmLvw动画
             ' A numeric name with no Tag means the record is unedited, so a copy of the archive's
             ' decompressed bytes is used. Otherwise the Tag holds bytes stored by an earlier save.
             If IsNumeric(lvi.Name) AndAlso lvi.Tag Is Nothing Then
-                data = EVA.Item((lvi.Name)).解压后数据.Clone
+                data = EVA.Item(lvi.Name).解压后数据
             Else
                 data = lvi.Tag
             End If
-            lvi = Nothing
             Dim oEA As New cEA(data)
 
             '---------------------------------------------------------------------------------图像
@@ -84,8 +83,6 @@ Partial Friend Class frmLvw动画
                     ' Selecting the first item raises ItemSelected, which refreshes the buttons
                     ' and the info panel.
                     .Items.Item(0).Selected = True
-                Else
-
                 End If
                 .AutoResizeColumns()
             End With
@@ -106,8 +103,6 @@ Partial Friend Class frmLvw动画
                         .Items.Add(li)
                     Next
                     .Items.Item(0).Selected = True
-                Else
-
                 End If
                 .AutoResizeColumns()
             End With
@@ -129,8 +124,6 @@ Partial Friend Class frmLvw动画
                         .Items.Add(li)
                     Next
                     .Items.Item(0).Selected = True
-                Else
-
                 End If
                 .AutoResizeColumns()
             End With
@@ -186,7 +179,7 @@ Partial Friend Class frmLvw动画
             Dim lvi As ListViewItem = frmLvw.lvw.SelectedItems.Item(0)
             Dim old(), bak() As Byte
             If IsNumeric(lvi.Name) AndAlso lvi.Tag Is Nothing Then
-                old = EVA.Item((lvi.Name)).解压后数据.Clone
+                old = EVA.Item(lvi.Name).解压后数据
             Else
                 old = lvi.Tag
             End If
@@ -202,7 +195,6 @@ Partial Friend Class frmLvw动画
                 frmLvw.RefreshItem()
                 MsgBox("Item" + lvi.Text + "保存完毕！", MsgBoxStyle.Information, frmMain.Text)
             End If
-            lvi = Nothing
             '---------------------------------------------------------------------------------添加
         ElseIf sender Is btn添加 Then
             Dim lvw As ListViewEx
@@ -326,19 +318,16 @@ Partial Friend Class frmLvw动画
                     ' target item the same array.
                     tmp图像.Tag = lvi.Tag
                     btn粘贴.Enabled = True
-                    lvi = Nothing
                 Case 1
                     Dim lvi As ListViewItem = lvw1.SelectedItems.Item(0)
                     tmp文字 = lvi.Clone
                     tmp文字.Tag = lvi.Tag
                     btn粘贴.Enabled = True
-                    lvi = Nothing
                 Case 2
                     Dim lvi As ListViewItem = lvw2.SelectedItems.Item(0)
                     tmp音乐 = lvi.Clone
                     tmp音乐.Tag = lvi.Tag
                     btn粘贴.Enabled = True
-                    lvi = Nothing
             End Select
             '---------------------------------------------------------------------------------粘贴
         ElseIf sender Is btn粘贴 Then
@@ -349,19 +338,16 @@ Partial Friend Class frmLvw动画
                     lvi.Tag = tmp图像.Tag
                     RefreshItem()
                     frm动画.GetInfo(lvw0)
-                    lvi = Nothing
                 Case 1
                     Dim lvi As ListViewItem = lvw1.SelectedItems.Item(0)
                     lvi.Tag = tmp文字.Tag
                     RefreshItem()
                     frm动画.GetInfo(lvw1)
-                    lvi = Nothing
                 Case 2
                     Dim lvi As ListViewItem = lvw2.SelectedItems.Item(0)
                     lvi.Tag = tmp音乐.Tag
                     RefreshItem()
                     frm动画.GetInfo(lvw2)
-                    lvi = Nothing
             End Select
         End If
     End Sub
@@ -380,7 +366,6 @@ Partial Friend Class frmLvw动画
                     lvi.SubItems(1).Text = .时间轴.ToString
                     lvi.SubItems(2).Text = .描述
                 End With
-                lvi = Nothing
                 lvw0.AutoResizeColumns()
             Case 1
                 lvi = lvw1.SelectedItems.Item(0)
@@ -390,7 +375,6 @@ Partial Friend Class frmLvw动画
                     lvi.SubItems(2).Text = .字号
                     lvi.SubItems(3).Text = .dp
                 End With
-                lvi = Nothing
                 lvw1.AutoResizeColumns()
             Case 2
                 lvi = lvw2.SelectedItems.Item(0)
@@ -398,7 +382,6 @@ Partial Friend Class frmLvw动画
                     lvi.Text = If(.时间轴 = &HFFFF, -1, .时间轴)
                     lvi.SubItems(1).Text = mEA.音轨名(.音轨)
                 End With
-                lvi = Nothing
                 lvw2.AutoResizeColumns()
         End Select
     End Sub
@@ -451,7 +434,6 @@ Partial Friend Class frmLvw动画
     End Function
 
     Private Sub lvw_ItemSelected(ByVal sender As ListViewEx, ByVal e As System.Windows.Forms.ListViewItemSelectionChangedEventArgs) Handles lvw0.ItemSelected, lvw1.ItemSelected, lvw2.ItemSelected
-        Dim data() As Byte = sender.SelectedItems.Item(0).Tag
         ItemSelected()
         frm动画.GetInfo(sender)
         ' Focus goes back to the list after the info panel is refreshed.
@@ -521,53 +503,35 @@ Partial Friend Class frmLvw动画
                 ' is found, it returns -1.
                 Case 4, 5, 6 '拉伸
                     Dim j As Integer = i - 1
-                    Dim b As Boolean = False
                     Do While j >= 0
-                        Dim bytItem() As Byte = lvw0.Items(j).Tag
-                        Dim obj As New cEA.图像(bytItem)
-                        Dim c As Boolean = (obj.类型 = type - 3)
-                        If c Then
+                        If New cEA.图像(lvw0.Items(j).Tag).类型 = type - 3 Then
                             Return j
                         End If
                         j -= 1
                     Loop
-                    If Not b Then
-                        Return -1
-                    End If
+                    Return -1
                 ' Types 7 and 8 look back for types 2 and 3.
                 Case 7, 8 '颜色
                     Dim j As Integer = i - 1
-                    Dim b As Boolean = False
                     Do While j >= 0
-                        Dim bytItem() As Byte = lvw0.Items(j).Tag
-                        Dim obj As New cEA.图像(bytItem)
-                        Dim c As Boolean = (obj.类型 = type - 5)
-                        If c Then
+                        If New cEA.图像(lvw0.Items(j).Tag).类型 = type - 5 Then
                             Return j
                         End If
                         j -= 1
                     Loop
-                    If Not b Then
-                        Return -1
-                    End If
+                    Return -1
                 Case 9, 10
                     Return -1
                 ' Types 11 and 12 also look back for types 2 and 3.
                 Case 11, 12
                     Dim j As Integer = i - 1
-                    Dim b As Boolean = False
                     Do While j >= 0
-                        Dim bytItem() As Byte = lvw0.Items(j).Tag
-                        Dim obj As New cEA.图像(bytItem)
-                        Dim c As Boolean = (obj.类型 = type - 9)
-                        If c Then
+                        If New cEA.图像(lvw0.Items(j).Tag).类型 = type - 9 Then
                             Return j
                         End If
                         j -= 1
                     Loop
-                    If Not b Then
-                        Return -1
-                    End If
+                    Return -1
                 Case 13
                     Return i
                 Case Else

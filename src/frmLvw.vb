@@ -424,7 +424,7 @@ Partial Friend Class frmLvw
                         ' keeps its original packed bytes. Any other entry writes its Tag bytes
                         ' unpacked.
                         If IsNumeric(.Name) AndAlso .Tag Is Nothing Then
-                            temp = EVA.Item(.Name).原始数据().Clone()
+                            temp = EVA.Item(.Name).原始数据()
                         Else
                             temp = .Tag
                         End If
@@ -447,11 +447,10 @@ Partial Friend Class frmLvw
 
     Private Sub lvw_ItemSelected(ByVal sender As ListViewEx, ByVal e As System.Windows.Forms.ListViewItemSelectionChangedEventArgs) Handles lvw.ItemSelected
 
-        Dim tmpEAItem As ListViewItem = lvw.SelectedItems(0)
         Dim s() As Byte
-        With tmpEAItem
+        With lvw.SelectedItems(0)
             If IsNumeric(.Name) AndAlso .Tag Is Nothing Then
-                s = EVA.Item(.Name).解压后数据().Clone
+                s = EVA.Item(.Name).解压后数据()
             Else
                 s = .Tag
             End If

@@ -362,71 +362,65 @@ Friend Class frm动画
             Me.GetInfo(frmLvw动画.lvw0)
         ElseIf sender Is btn保存_图像 Then
             With frmLvw动画
-                ' a0 is written only by the branches that cover two types with one layout. In
-                ' those branches the chosen index, not a fixed value, must go into the record.
-                Dim a0() As Byte = BitConverter.GetBytes(CUShort(cbo.SelectedIndex))
+                ' typeBytes is written only by the branches that cover two types with one layout.
+                ' In those branches the chosen index, not a fixed value, must go into the record.
+                Dim typeBytes() As Byte = BitConverter.GetBytes(CUShort(cbo.SelectedIndex))
                 Select Case cbo.SelectedIndex
                     Case 0
                         .lvw0.SelectedItems.Item(0).Tag = mArray.StrtoArray("02 00 00 00 FF FF 00 00")
                     Case cEA.类型.单色
-                        Dim a1() As Byte = BitConverter.GetBytes(btn单色.BackColor.ToArgb)
-                        .lvw0.SelectedItems.Item(0).Tag = mArray.ArrayCombine(mArray.StrtoArray("03 00 01 00 FF FF 00 00"), a1)
+                        Dim colourBytes() As Byte = BitConverter.GetBytes(btn单色.BackColor.ToArgb)
+                        .lvw0.SelectedItems.Item(0).Tag = mArray.ArrayCombine(mArray.StrtoArray("03 00 01 00 FF FF 00 00"), colourBytes)
                     Case cEA.类型.CGⅠ
-                        Dim a1() As Byte = BitConverter.GetBytes(CUShort(cboCGⅠ.SelectedIndex))
-                        .lvw0.SelectedItems.Item(0).Tag = mArray.ArrayCombine(mArray.StrtoArray("02 00 02 00 FF FF"), a1)
+                        Dim cgBytes() As Byte = BitConverter.GetBytes(CUShort(cboCGⅠ.SelectedIndex))
+                        .lvw0.SelectedItems.Item(0).Tag = mArray.ArrayCombine(mArray.StrtoArray("02 00 02 00 FF FF"), cgBytes)
                     Case cEA.类型.CGⅡ
-                        Dim a1() As Byte = BitConverter.GetBytes(CUShort(cboCGⅡ.SelectedIndex))
-                        .lvw0.SelectedItems.Item(0).Tag = mArray.ArrayCombine(mArray.StrtoArray("02 00 03 00 FF FF"), a1)
+                        Dim cgBytes() As Byte = BitConverter.GetBytes(CUShort(cboCGⅡ.SelectedIndex))
+                        .lvw0.SelectedItems.Item(0).Tag = mArray.ArrayCombine(mArray.StrtoArray("02 00 03 00 FF FF"), cgBytes)
                     Case cEA.类型.Y轴移动
-                        Dim a2 As cEA.时间轴 = txt时间轴_图像.时间轴
-                        Dim a2b() As Byte = a2.GetBytes
+                        Dim timelineBytes() As Byte = txt时间轴_图像.时间轴.GetBytes
                         ' The style index is written as a 4-byte Integer. Most other fields here
                         ' are written as 2-byte UShort values.
-                        Dim a3() As Byte = BitConverter.GetBytes(cbo风格.SelectedIndex)
-                        Dim a4() As Byte = mArray.RectangletoArray(cbo.SelectedIndex, txt矩形.dstRect)
-                        .lvw0.SelectedItems.Item(0).Tag = mArray.ArrayCombine(mArray.StrtoArray("07 00 04 00"), a2b, a3, a4)
+                        Dim styleBytes() As Byte = BitConverter.GetBytes(cbo风格.SelectedIndex)
+                        Dim dstBytes() As Byte = mArray.RectangletoArray(cbo.SelectedIndex, txt矩形.dstRect)
+                        .lvw0.SelectedItems.Item(0).Tag = mArray.ArrayCombine(mArray.StrtoArray("07 00 04 00"), timelineBytes, styleBytes, dstBytes)
                     Case cEA.类型.摇镜头Ⅰ, cEA.类型.摇镜头Ⅱ
-                        Dim a2 As cEA.时间轴 = txt时间轴_图像.时间轴
-                        Dim a2b() As Byte = a2.GetBytes
+                        Dim timelineBytes() As Byte = txt时间轴_图像.时间轴.GetBytes
                         ' As with Y轴移动, the style goes in as 4 bytes.
-                        Dim a3() As Byte = BitConverter.GetBytes(cbo风格.SelectedIndex)
-                        Dim a5() As Byte = mArray.RectangletoArray(cbo.SelectedIndex, txt矩形Ⅰ.srcRect)
-                        Dim a4() As Byte = mArray.RectangletoArray(cbo.SelectedIndex, txt矩形Ⅰ.dstRect)
-                        .lvw0.SelectedItems.Item(0).Tag = mArray.ArrayCombine(mArray.StrtoArray("0B 00"), a0, a2b, a3, a5, a4)
+                        Dim styleBytes() As Byte = BitConverter.GetBytes(cbo风格.SelectedIndex)
+                        Dim srcBytes() As Byte = mArray.RectangletoArray(cbo.SelectedIndex, txt矩形Ⅰ.srcRect)
+                        Dim dstBytes() As Byte = mArray.RectangletoArray(cbo.SelectedIndex, txt矩形Ⅰ.dstRect)
+                        .lvw0.SelectedItems.Item(0).Tag = mArray.ArrayCombine(mArray.StrtoArray("0B 00"), typeBytes, timelineBytes, styleBytes, srcBytes, dstBytes)
                     Case cEA.类型.摇镜头ⅠandⅡ, cEA.类型.摇镜头ⅡandⅠ
-                        Dim a2 As cEA.时间轴 = txt时间轴_图像.时间轴
-                        Dim a2b() As Byte = a2.GetBytes
-                        Dim a5() As Byte = mArray.RectangletoArray(cbo.SelectedIndex, txt矩形Ⅰ.srcRect)
-                        Dim a4() As Byte = mArray.RectangletoArray(cbo.SelectedIndex, txt矩形Ⅰ.dstRect)
-                        Dim a7() As Byte = mArray.RectangletoArray(cbo.SelectedIndex, txt矩形Ⅱ.srcRect)
-                        Dim a6() As Byte = mArray.RectangletoArray(cbo.SelectedIndex, txt矩形Ⅱ.dstRect)
-                        .lvw0.SelectedItems.Item(0).Tag = mArray.ArrayCombine(mArray.StrtoArray("12 00"), a0, a2b, a5, a4, a7, a6)
+                        Dim timelineBytes() As Byte = txt时间轴_图像.时间轴.GetBytes
+                        Dim srcBytesⅠ() As Byte = mArray.RectangletoArray(cbo.SelectedIndex, txt矩形Ⅰ.srcRect)
+                        Dim dstBytesⅠ() As Byte = mArray.RectangletoArray(cbo.SelectedIndex, txt矩形Ⅰ.dstRect)
+                        Dim srcBytesⅡ() As Byte = mArray.RectangletoArray(cbo.SelectedIndex, txt矩形Ⅱ.srcRect)
+                        Dim dstBytesⅡ() As Byte = mArray.RectangletoArray(cbo.SelectedIndex, txt矩形Ⅱ.dstRect)
+                        .lvw0.SelectedItems.Item(0).Tag = mArray.ArrayCombine(mArray.StrtoArray("12 00"), typeBytes, timelineBytes, srcBytesⅠ, dstBytesⅠ, srcBytesⅡ, dstBytesⅡ)
                     Case cEA.类型.复制Ⅰ, cEA.类型.复制Ⅱ
-                        Dim a2 As cEA.时间轴 = txt时间轴_图像.时间轴
-                        Dim a2b() As Byte = a2.GetBytes
-                        Dim a6() As Byte = BitConverter.GetBytes(CUShort(cbo方向Ⅰ.SelectedIndex))
+                        Dim timelineBytes() As Byte = txt时间轴_图像.时间轴.GetBytes
+                        Dim directionBytes() As Byte = BitConverter.GetBytes(CUShort(cbo方向Ⅰ.SelectedIndex))
                         ' The width cannot exceed the larger image side set above, which keeps it
                         ' well inside the UShort range.
-                        Dim a7() As Byte = BitConverter.GetBytes(CUShort(num宽度.Value))
-                        Dim a5() As Byte = mArray.RectangletoArray(cbo.SelectedIndex, txt矩形Ⅰ.srcRect)
-                        Dim a4() As Byte = mArray.RectangletoArray(cbo.SelectedIndex, txt矩形Ⅰ.dstRect)
-                        .lvw0.SelectedItems.Item(0).Tag = mArray.ArrayCombine(mArray.StrtoArray("0B 00"), a0, a2b, a6, a7, a5, a4)
+                        Dim widthBytes() As Byte = BitConverter.GetBytes(CUShort(num宽度.Value))
+                        Dim srcBytes() As Byte = mArray.RectangletoArray(cbo.SelectedIndex, txt矩形Ⅰ.srcRect)
+                        Dim dstBytes() As Byte = mArray.RectangletoArray(cbo.SelectedIndex, txt矩形Ⅰ.dstRect)
+                        .lvw0.SelectedItems.Item(0).Tag = mArray.ArrayCombine(mArray.StrtoArray("0B 00"), typeBytes, timelineBytes, directionBytes, widthBytes, srcBytes, dstBytes)
                     Case cEA.类型.复制Ⅲ
-                        Dim a2 As cEA.时间轴 = txt时间轴_图像.时间轴
-                        Dim a2b() As Byte = a2.GetBytes
+                        Dim timelineBytes() As Byte = txt时间轴_图像.时间轴.GetBytes
                         ' The direction index is split into two fields of a 4-byte value. Bits 0–1
                         ' stay in place, and bits 2–3 move up by 14 to bits 16–17. For example,
                         ' index 5 gives (5 And 3) = 1 and (5 And 12) = 4, so the value is 1 + (4
                         ' << 14) = 65537. Only the low four bits of the index are kept.
-                        Dim a3 As Integer = (cbo方向Ⅱ.SelectedIndex And 3) + ((cbo方向Ⅱ.SelectedIndex And 12) << 14)
-                        Dim a3b() As Byte = BitConverter.GetBytes(a3)
-                        Dim a4() As Byte = BitConverter.GetBytes(CUShort(num宽度.Value))
-                        Dim a5() As Byte = BitConverter.GetBytes(CUShort(cboCGⅠ.SelectedIndex))
-                        .lvw0.SelectedItems.Item(0).Tag = mArray.ArrayCombine(mArray.StrtoArray("04 00 0D 00"), a2b, a3b, a4, a5)
+                        Dim direction As Integer = (cbo方向Ⅱ.SelectedIndex And 3) + ((cbo方向Ⅱ.SelectedIndex And 12) << 14)
+                        Dim directionBytes() As Byte = BitConverter.GetBytes(direction)
+                        Dim widthBytes() As Byte = BitConverter.GetBytes(CUShort(num宽度.Value))
+                        Dim cgBytes() As Byte = BitConverter.GetBytes(CUShort(cboCGⅠ.SelectedIndex))
+                        .lvw0.SelectedItems.Item(0).Tag = mArray.ArrayCombine(mArray.StrtoArray("04 00 0D 00"), timelineBytes, directionBytes, widthBytes, cgBytes)
                     Case cEA.类型.继续动作
-                        Dim a2 As cEA.时间轴 = txt时间轴_图像.时间轴
-                        Dim a2b() As Byte = a2.GetBytes
-                        .lvw0.SelectedItems.Item(0).Tag = mArray.ArrayCombine(mArray.StrtoArray("02 00 0E 00"), a2b)
+                        Dim timelineBytes() As Byte = txt时间轴_图像.时间轴.GetBytes
+                        .lvw0.SelectedItems.Item(0).Tag = mArray.ArrayCombine(mArray.StrtoArray("02 00 0E 00"), timelineBytes)
                     Case Else
                         ' Unsupported types, including 放大Ⅰ and 放大Ⅱ, leave before RefreshItem, so
                         ' the entry's Tag keeps its previous bytes.
@@ -842,29 +836,26 @@ Friend Class frm动画
             Me.GetInfo(frmLvw动画.lvw1)
         ElseIf sender Is btn保存_文字 Then
             With frmLvw动画
-                Dim ts As cEA.时间轴 = txt时间轴_文字.时间轴
-                Dim tb() As Byte = ts.GetBytes
-                Dim b0() As Byte = txt坐标.GetBytes
+                Dim timelineBytes() As Byte = txt时间轴_文字.时间轴.GetBytes
+                Dim pointBytes() As Byte = txt坐标.GetBytes
                 ' The font size is 1 to 200 and is written as 2 bytes.
-                Dim b1() As Byte = BitConverter.GetBytes(CUShort(num字号.Value))
-                Dim ws As cEA.风格 = txt淡入.风格
-                Dim b2() As Byte = ws.GetBytes
-                ws = txt淡出.风格
-                Dim b3() As Byte = ws.GetBytes
+                Dim sizeBytes() As Byte = BitConverter.GetBytes(CUShort(num字号.Value))
+                Dim fadeInBytes() As Byte = txt淡入.风格.GetBytes
+                Dim fadeOutBytes() As Byte = txt淡出.风格.GetBytes
                 ' The record stores lines separated by LF. This undoes the LF to CRLF conversion
                 ' done when the text was loaded into the multiline box.
-                Dim dps As String = Replace(txt.Text, vbCrLf, vbLf)
-                Dim l As Integer = mChar.编码长度(dps)
+                Dim content As String = Replace(txt.Text, vbCrLf, vbLf)
+                Dim l As Integer = mChar.编码长度(content)
                 ' This rounds the encoded length up to the next multiple of 4. For example, 10
                 ' becomes 12 and 12 stays 12.
                 If l Mod 4 > 0 Then l = (l \ 4 + 1) * 4
-                Dim b4() As Byte = mChar.编码(dps, l)
+                Dim textBytes() As Byte = mChar.编码(content, l)
                 ' The leading count is 6 plus the padded text length in 4-byte units. A text of 10
                 ' encoded bytes pads to 12 and gives 6 + 3 = 9. Empty text stays at 0 bytes and
                 ' gives 6. l is always a multiple of 4 here, so l / 4 is exact even though /
                 ' yields a Double.
-                Dim b5() As Byte = BitConverter.GetBytes(CUShort(6 + l / 4))
-                .lvw1.SelectedItems.Item(0).Tag = mArray.ArrayCombine(b5, mArray.StrtoArray("20 00"), tb, b0, b1, b2, b3, mArray.StrtoArray("00 00"), b4)
+                Dim countBytes() As Byte = BitConverter.GetBytes(CUShort(6 + l / 4))
+                .lvw1.SelectedItems.Item(0).Tag = mArray.ArrayCombine(countBytes, mArray.StrtoArray("20 00"), timelineBytes, pointBytes, sizeBytes, fadeInBytes, fadeOutBytes, mArray.StrtoArray("00 00"), textBytes)
                 .RefreshItem()
                 Me.GetInfo(frmLvw动画.lvw1)
             End With
@@ -887,11 +878,11 @@ Friend Class frm动画
             Me.GetInfo(frmLvw动画.lvw2)
         ElseIf sender Is btn保存_音乐 Then
             With frmLvw动画
-                Dim bt() As Byte = BitConverter.GetBytes(CUShort(num时间轴.Value))
+                Dim timeBytes() As Byte = BitConverter.GetBytes(CUShort(num时间轴.Value))
                 ' The stored track number is the combo index plus 2, matching the list built from
                 ' tracks 2 to 25.
-                Dim ba() As Byte = BitConverter.GetBytes(CUShort(cbo音乐.SelectedIndex + 2))
-                .lvw2.SelectedItems.Item(0).Tag = mArray.ArrayCombine(mArray.StrtoArray("02 00 31 00"), bt, ba)
+                Dim trackBytes() As Byte = BitConverter.GetBytes(CUShort(cbo音乐.SelectedIndex + 2))
+                .lvw2.SelectedItems.Item(0).Tag = mArray.ArrayCombine(mArray.StrtoArray("02 00 31 00"), timeBytes, trackBytes)
                 .RefreshItem()
                 Me.GetInfo(frmLvw动画.lvw2)
             End With

@@ -32,7 +32,7 @@ Friend Module mArray
         Dim m As Integer = s.Length
         ReDim b(m - 1)
         For i As Integer = 0 To m - 1
-            b(i) = Convert.ToByte(CStr(s(i)), 16) 'ToByte括号里最好是string
+            b(i) = Convert.ToByte(s(i), 16)
         Next
         Return b
     End Function
@@ -56,22 +56,22 @@ Friend Module mArray
     ''' </summary>
     Public Function RectangletoArray(ByVal n As Integer, ByVal r As Rectangle) As Byte()
         Dim b() As Byte
-        Dim lng()() As Byte
+        Dim fields()() As Byte
         Select Case n
             Case 4 To 6, 9 To 12
-                ReDim lng(3)
-                lng(0) = BitConverter.GetBytes(r.X)
-                lng(1) = BitConverter.GetBytes(r.Y)
-                lng(2) = BitConverter.GetBytes(r.X + r.Width)
-                lng(3) = BitConverter.GetBytes(r.Y + r.Height)
-                b = ArrayCombine(lng)
+                ReDim fields(3)
+                fields(0) = BitConverter.GetBytes(r.X)
+                fields(1) = BitConverter.GetBytes(r.Y)
+                fields(2) = BitConverter.GetBytes(r.X + r.Width)
+                fields(3) = BitConverter.GetBytes(r.Y + r.Height)
+                b = ArrayCombine(fields)
             Case 7 To 8
-                ReDim lng(3)
-                lng(0) = BitConverter.GetBytes(r.X)
-                lng(1) = BitConverter.GetBytes(r.Y)
-                lng(2) = BitConverter.GetBytes(r.Width)
-                lng(3) = BitConverter.GetBytes(r.Height)
-                b = ArrayCombine(lng)
+                ReDim fields(3)
+                fields(0) = BitConverter.GetBytes(r.X)
+                fields(1) = BitConverter.GetBytes(r.Y)
+                fields(2) = BitConverter.GetBytes(r.Width)
+                fields(3) = BitConverter.GetBytes(r.Height)
+                b = ArrayCombine(fields)
         End Select
         Return b
     End Function

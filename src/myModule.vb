@@ -1,7 +1,4 @@
-Imports System.Reflection
-Imports System.Runtime.InteropServices
 Imports System.Runtime.Remoting.Messaging
-Imports Microsoft.VisualBasic.FileIO
 Module myModule
     Friend ini As String = My.Application.Info.DirectoryPath & "\config.ini"
     Friend GamePath As String
