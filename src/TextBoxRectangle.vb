@@ -132,7 +132,7 @@ Friend Class TextBoxRectangle
         End If
 
     End Sub
-    Public Property DstRect As System.Drawing.Rectangle
+    Public Property dstRect As System.Drawing.Rectangle
         Get
             Return New System.Drawing.Rectangle(numDstX.Value, numDstY.Value, numDstWidth.Value, numDstHeight.Value)
         End Get
@@ -219,7 +219,7 @@ Friend Class TextBoxRectangle
 
     Private Sub num_ValueChanged(ByVal sender As CalneNex.ToolStripLabelNumericUpDown, ByVal e As System.EventArgs) Handles numSrcX.ValueChanged, numSrcY.ValueChanged, numSrcWidth.ValueChanged, numSrcHeight.ValueChanged, numDstX.ValueChanged, numDstY.ValueChanged, numDstWidth.ValueChanged, numDstHeight.ValueChanged
         ' The width and height caps follow every change of destination X or Y, whether it came
-        ' from the menu or from DstRect. This keeps X plus Width within MaximumDstRight and Y plus
+        ' from the menu or from dstRect. This keeps X plus Width within MaximumDstRight and Y plus
         ' Height within MaximumDstBottom.
         If sender Is numDstX Then
             MaximumDstWidth = MaximumDstRight - sender.Value
@@ -227,13 +227,13 @@ Friend Class TextBoxRectangle
             MaximumDstHeight = MaximumDstBottom - sender.Value
         End If
         ' Only a change in the focused field rebuilds a rectangle. Writes that the srcRect and
-        ' DstRect setters make to unfocused fields are skipped here, so a setter raises its event
+        ' dstRect setters make to unfocused fields are skipped here, so a setter raises its event
         ' once instead of re-entering for each field.
         If sender.Focused Then
             If sender Is numSrcX OrElse sender Is numSrcY OrElse sender Is numSrcWidth OrElse sender Is numSrcHeight Then
                 srcRect = New System.Drawing.Rectangle(numSrcX.Value, numSrcY.Value, numSrcWidth.Value, numSrcHeight.Value)
             ElseIf sender Is numDstX OrElse sender Is numDstY OrElse sender Is numDstWidth OrElse sender Is numDstHeight Then
-                DstRect = New System.Drawing.Rectangle(numDstX.Value, numDstY.Value, numDstWidth.Value, numDstHeight.Value)
+                dstRect = New System.Drawing.Rectangle(numDstX.Value, numDstY.Value, numDstWidth.Value, numDstHeight.Value)
             End If
         End If
     End Sub
@@ -267,12 +267,12 @@ Friend Class TextBoxRectangle
                 mnuDst.Visible = False
             Else
                 ' Destination text always carries an @ prefix; source text never does.
-                Me.Text = "@" & DstRect.ToString()
+                Me.Text = "@" & dstRect.ToString()
                 mnuSrc.Visible = False
                 mnuDst.Visible = True
             End If
         Else
-            Me.Text = "@" & DstRect.ToString()
+            Me.Text = "@" & dstRect.ToString()
             mnuSrc.Visible = False
             If ShowIn Then
                 mnuDst.Visible = False

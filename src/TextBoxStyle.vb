@@ -5,14 +5,14 @@
 <ToolboxBitmap(GetType(TextBox))> Friend Class TextBoxStyle : Inherits TextBox
 
     Friend WithEvents mnu As ContextMenuStrip
-    Friend WithEvents cboStyle As ToolStripLabelCombobox
+    Friend WithEvents cboStyle As ToolStripLabelComboBox
     Friend WithEvents numDuration As ToolStripLabelNumericUpDown
 
     Sub New()
         ' ReadOnly keeps typed text out, so Text is written only by UpdateView.
         Me.ReadOnly = True
 
-        cboStyle = New ToolStripLabelCombobox() _
+        cboStyle = New ToolStripLabelComboBox() _
             With {.Caption = "Style"}
 
         numDuration = New ToolStripLabelNumericUpDown() _
@@ -42,7 +42,7 @@
                 numDuration.Value = Value._Duration
             End If
 
-            RaiseEvent PropertyChanged(Me, New EventArgs)
+            RaiseEvent StyleChanged(Me, New EventArgs)
         End Set
     End Property
 
@@ -78,7 +78,7 @@
         mnu.Show(Me, 0, Height)
     End Sub
 
-    Private Sub cbo_SelectedIndexChanged(sender As ToolStripLabelCombobox, e As EventArgs) _
+    Private Sub cbo_SelectedIndexChanged(sender As ToolStripLabelComboBox, e As EventArgs) _
         Handles cboStyle.SelectedIndexChanged
 
         风格 = New cEA.风格(cboStyle.Value, numDuration.Value)
@@ -96,10 +96,10 @@
         风格 = New cEA.风格(cboStyle.Value, numDuration.Value)
     End Sub
 
-    Public Event PropertyChanged(sender As TextBoxStyle, e As EventArgs)
+    Public Event StyleChanged(sender As TextBoxStyle, e As EventArgs)
 
-    Private Sub _PropertyChanged(sender As TextBoxStyle, e As EventArgs) _
-        Handles Me.PropertyChanged
+    Private Sub _StyleChanged(sender As TextBoxStyle, e As EventArgs) _
+        Handles Me.StyleChanged
 
         UpdateView()
     End Sub

@@ -32,13 +32,13 @@ End Class
 <ToolboxBitmap(GetType(ComboBox))> _
 <System.Windows.Forms.Design.ToolStripItemDesignerAvailability(
         System.Windows.Forms.Design.ToolStripItemDesignerAvailability.All)>
-Friend Class ToolStripLabelCombobox : Inherits ToolStripControlHost
+Friend Class ToolStripLabelComboBox : Inherits ToolStripControlHost
 
     Public Sub New()
         MyBase.New(New LabelComboBox())
     End Sub
 
-    Public ReadOnly Property LabelCombobox() As LabelComboBox
+    Public ReadOnly Property LabelComboBox() As LabelComboBox
         Get
             ' The hosted control is fixed by the constructor as a LabelComboBox, so this cast does
             ' not yield Nothing.
@@ -48,19 +48,19 @@ Friend Class ToolStripLabelCombobox : Inherits ToolStripControlHost
 
     Public Property Caption() As String
         Get
-            Return LabelCombobox.Caption
+            Return LabelComboBox.Caption
         End Get
         Set(ByVal value As String)
-            LabelCombobox.Caption = value
+            LabelComboBox.Caption = value
         End Set
     End Property
 
     Public Property Value() As Int32
         Get
-            Return LabelCombobox.Value
+            Return LabelComboBox.Value
         End Get
         Set(ByVal value As Int32)
-            LabelCombobox.Value = value
+            LabelComboBox.Value = value
         End Set
     End Property
 
@@ -68,14 +68,14 @@ Friend Class ToolStripLabelCombobox : Inherits ToolStripControlHost
         Get
             ' Returns the inner combo's own list, so items added here appear in the drop-down at
             ' once.
-            Return LabelCombobox.cbo.Items
+            Return LabelComboBox.cbo.Items
         End Get
     End Property
 
     Public Overrides ReadOnly Property Focused() As Boolean
         Get
             ' TextBoxStyle reads this to tell a user pick apart from a change made in code.
-            Return LabelCombobox.Focused
+            Return LabelComboBox.Focused
         End Get
     End Property
 
@@ -83,11 +83,11 @@ Friend Class ToolStripLabelCombobox : Inherits ToolStripControlHost
         MyBase.OnSubscribeControlEvents(c)
         ' The host calls this when the control is attached and the unsubscribe override when it is
         ' detached. That keeps exactly one handler on the control.
-        AddHandler LabelCombobox.SelectedIndexChanged, AddressOf OnSelectedIndexChanged
+        AddHandler LabelComboBox.SelectedIndexChanged, AddressOf OnSelectedIndexChanged
     End Sub
     Protected Overrides Sub OnUnsubscribeControlEvents(c As Control)
         MyBase.OnUnsubscribeControlEvents(c)
-        RemoveHandler LabelCombobox.SelectedIndexChanged, AddressOf OnSelectedIndexChanged
+        RemoveHandler LabelComboBox.SelectedIndexChanged, AddressOf OnSelectedIndexChanged
     End Sub
 
     Public Event SelectedIndexChanged As EventHandler
@@ -101,7 +101,7 @@ Friend Class ToolStripLabelCombobox : Inherits ToolStripControlHost
 End Class
 
 ''' <summary>
-''' Same pattern as ToolStripLabelCombobox, hosting a LabelNumericUpDown and re-raising its
+''' Same pattern as ToolStripLabelComboBox, hosting a LabelNumericUpDown and re-raising its
 ''' ValueChanged.
 ''' </summary>
 <ToolboxBitmap(GetType(NumericUpDown))> _

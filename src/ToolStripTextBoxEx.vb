@@ -206,10 +206,10 @@ Friend Class ToolStripTextBoxRectangle
 
     Public Overloads Property dstRect() As Rectangle
         Get
-            Return TextBox.DstRect
+            Return TextBox.dstRect
         End Get
         Set(ByVal value As Rectangle)
-            TextBox.DstRect = value
+            TextBox.dstRect = value
         End Set
     End Property
 
