@@ -140,9 +140,8 @@ Class frmMain
             ShowObj(True)
         Else
             '设置“当前模块”变量
-            For Each itm In tool.Items
-                ' Every tool item must be a ToolStripButton, or DirectCast throws.
-                Dim tbtn As ToolStripButton = DirectCast(itm, ToolStripButton)
+            ' Every tool item must be a ToolStripButton, or the loop throws.
+            For Each tbtn As ToolStripButton In tool.Items
                 If tbtn Is sender Then
                     tbtn.Checked = True
                     ' Substring(3) strips "obj", so "obj动画" becomes "动画". This must match the

@@ -329,10 +329,10 @@ Friend Class frm动画
     End Sub
 
     ''' <summary>
-    ''' i is compared late-bound. Only solid-colour and CG entries, including 复制Ⅲ, produce an image.
-    ''' Any other type at index i, or a negative i, leaves the input picture empty.
+    ''' Only solid-colour and CG entries, including 复制Ⅲ, produce an image. Any other type at index
+    ''' i, or a negative i, leaves the input picture empty.
     ''' </summary>
-    Public Sub GetImage(ByVal i As Object)
+    Public Sub GetImage(ByVal i As Integer)
         If i >= 0 Then
             Dim b() As Byte = frmLvw动画.lvw0.Items.Item(i).Tag
             With New cEA.图像(b)
@@ -723,7 +723,7 @@ Friend Class frm动画
         Call Me.srcRectChanged(sender)
     End Sub
 
-    Public Sub srcRectChanged(ByRef txt As ToolStripTextBoxRectangle)
+    Public Sub srcRectChanged(ByVal txt As ToolStripTextBoxRectangle)
         Dim rct0 As Rectangle = txt.srcRect
         If txt Is txt矩形Ⅰ Then
             With pic输入RectⅠ
@@ -756,7 +756,7 @@ Friend Class frm动画
         Call Me.dstRectChanged(sender)
     End Sub
 
-    Public Sub dstRectChanged(ByRef txt As System.Windows.Forms.ToolStripControlHost)
+    Public Sub dstRectChanged(ByVal txt As System.Windows.Forms.ToolStripControlHost)
         If txt Is txt矩形 Then
             Dim rct0 As Rectangle = txt矩形.dstRect
             With pic输出Rect
